@@ -52,6 +52,10 @@ Public Class Form1Tests
         Return Enumerable.Range(0, 100).Select(Function(n) Symbol(form, n)).ToList()
     End Function
 
+    Private Shared Sub ClickToon(form As Form1)
+        form.Controls.OfType(Of Button).Single().PerformClick()
+    End Sub
+
     Private Shared Function GreyBox(form As Form1) As Label
         Return form.Controls.OfType(Of Label).Single(Function(l) l.BackColor = Color.DarkGray)
     End Function
@@ -77,7 +81,7 @@ Public Class Form1Tests
             Answerer.Answer = DialogResult.Yes
             Answerer.Watch = Function() GreyBox(form).Text
             Dim first = Symbol(form, 9)
-            form.Controls.OfType(Of Button).Single().PerformClick()
+            ClickToon(form)
             Dim second = Symbol(form, 9)
             GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(GreyBox(form), {EventArgs.Empty})
             Assert.Equal({"Instructies", "Opnieuw?", "Opnieuw?"}, Answerer.Captions)
@@ -90,7 +94,7 @@ Public Class Form1Tests
         Using form = Start()
             Answerer.Answer = DialogResult.Yes
             Dim before = Grid(form)
-            form.Controls.OfType(Of Button).Single().PerformClick()
+            ClickToon(form)
             Assert.Equal("", GreyBox(form).Text)
             Assert.NotEqual(before, Grid(form))
             AssertMultiplesOfNineShareOneSymbol(form)
@@ -102,7 +106,7 @@ Public Class Form1Tests
     Public Sub NoClosesTheWindow()
         Using form = Start()
             Answerer.Answer = DialogResult.No
-            form.Controls.OfType(Of Button).Single().PerformClick()
+            ClickToon(form)
             Assert.True(form.IsDisposed)
         End Using
     End Sub
