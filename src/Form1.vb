@@ -1,6 +1,6 @@
 Public Class Form1
     Dim LabelArray(9, 9) As Label
-    Dim LabelArray2(9, 9) As Label
+    Dim SymbolLabelArray(9, 9) As Label
     Friend WithEvents Toon As System.Windows.Forms.Button
     Friend WithEvents gedacht As System.Windows.Forms.Label
 
@@ -15,7 +15,7 @@ Public Class Form1
         For a = 0 To 9
             For b = 0 To 9
                 LabelArray(a, b) = New Label
-                LabelArray2(a, b) = New Label
+                SymbolLabelArray(a, b) = New Label
             Next
         Next
 
@@ -24,23 +24,23 @@ Public Class Form1
                 ' Each number label is at 50-pixel steps, with its symbol 25 pixels to the right.
                 ' The last column ends at x 550, left of the button at 575.
                 LabelArray(a, b).Location = New Point(50 * (b + 1), 25 * (a + 1))
-                LabelArray2(a, b).Location = New Point(50 * (b + 1) + 25, 25 * (a + 1))
+                SymbolLabelArray(a, b).Location = New Point(50 * (b + 1) + 25, 25 * (a + 1))
                 LabelArray(a, b).Size = New System.Drawing.Size(25, 25)
-                LabelArray2(a, b).Size = New System.Drawing.Size(25, 25)
-                LabelArray2(a, b).Font = New System.Drawing.Font("wingdings", 14, FontStyle.Regular, GraphicsUnit.Point)
+                SymbolLabelArray(a, b).Size = New System.Drawing.Size(25, 25)
+                SymbolLabelArray(a, b).Font = New System.Drawing.Font("wingdings", 14, FontStyle.Regular, GraphicsUnit.Point)
                 LabelArray(a, b).Font = New System.Drawing.Font("arial", 8, FontStyle.Regular, GraphicsUnit.Point)
                 ' The row is the tens digit and the column is the units digit. This is what lets a
                 ' \ 10 and a Mod 10 find a number's cell.
                 LabelArray(a, b).Text = "" & a * 10 + b
-                LabelArray2(a, b).Text = Convert.ToChar(Rand.Next(74, 124))
+                SymbolLabelArray(a, b).Text = Convert.ToChar(Rand.Next(74, 124))
                 LabelArray(a, b).BackColor = Color.Beige
-                LabelArray2(a, b).BackColor = Color.Orange
+                SymbolLabelArray(a, b).BackColor = Color.Orange
                 LabelArray(a, b).BorderStyle = BorderStyle.FixedSingle
                 LabelArray(a, b).TextAlign = ContentAlignment.MiddleCenter
-                LabelArray2(a, b).BorderStyle = BorderStyle.FixedSingle
-                LabelArray2(a, b).TextAlign = ContentAlignment.MiddleCenter
+                SymbolLabelArray(a, b).BorderStyle = BorderStyle.FixedSingle
+                SymbolLabelArray(a, b).TextAlign = ContentAlignment.MiddleCenter
                 Me.Controls.Add(LabelArray(a, b))
-                Me.Controls.Add(LabelArray2(a, b))
+                Me.Controls.Add(SymbolLabelArray(a, b))
             Next
         Next
 
@@ -49,7 +49,7 @@ Public Class Form1
             ' Any two-digit number minus its digits is 9 times its tens digit, so every possible
             ' result is 9, 18, ..., 81. Example: 47 - 4 - 7 = 36, whose cell is (3,6). This copies
             ' cell (0,9), which is 9, onto the rest.
-            LabelArray2(a \ 10, a Mod 10).Text = LabelArray2(0, 9).Text
+            SymbolLabelArray(a \ 10, a Mod 10).Text = SymbolLabelArray(0, 9).Text
         Next
 
         Toon = New Button
@@ -73,7 +73,7 @@ Public Class Form1
 
     Private Sub Toon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Toon.Click, gedacht.Click
         ' Reading only (0,9) works because every multiple-of-9 cell was given its symbol.
-        gedacht.Text = LabelArray2(0, 9).Text
+        gedacht.Text = SymbolLabelArray(0, 9).Text
         Dim antwoord = MessageBox.Show("Nog een keer?", "Opnieuw?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
         If antwoord = System.Windows.Forms.DialogResult.Yes Then
             gedacht.Text = ""
@@ -93,7 +93,7 @@ Public Class Form1
 
         For a = 0 To 9
             For b = 0 To 9
-                LabelArray2(a, b).Text = Convert.ToChar(Rand.Next(74, 124))
+                SymbolLabelArray(a, b).Text = Convert.ToChar(Rand.Next(74, 124))
             Next
         Next
 
@@ -102,7 +102,7 @@ Public Class Form1
         For a = 18 To 81 Step 9
             ' This must run after the random fill above, or the multiples of 9 would stop
             ' matching.
-            LabelArray2(a \ 10, a Mod 10).Text = LabelArray2(0, 9).Text
+            SymbolLabelArray(a \ 10, a Mod 10).Text = SymbolLabelArray(0, 9).Text
         Next
     End Sub
 
